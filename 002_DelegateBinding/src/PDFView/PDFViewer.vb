@@ -1,0 +1,605 @@
+Option Explicit On
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports System.Drawing.Imaging
+Imports System.Security.Permissions
+
+Namespace PDFView
+Partial Public Class PDFViewer
+    Inherits UserControl
+
+#Region "Member Variables"
+    Private _currentPage2 As Int32
+    Private _pageCount As Int32
+    Private _documentPath2 As String
+    Private _isDocumentLoaded As Boolean
+    Private _deleteTempPdf As Boolean
+    Private _documentPath As String
+    Private _pageCount2 As Int32
+    Private _currentPage As Int32
+    Private _renderDpi As Int32
+    Private _saveDpi As Int32
+    Private _isDirty As Boolean
+    Private _copyTextTooltip As String
+    Private _firstPageTooltip As String
+    Private _annotationText As String
+    Private _author As String
+    Private _keywords As String
+    Private _isEncrypted As Boolean
+    Private _zoomOutTooltip As String
+    Private _outlineTitle As String
+    Private _isOutlineLoaded As Boolean
+    Private _linkTarget As String
+    Private _rotateCTooltip As String
+    Private _isTempFileOwned As Boolean
+    Private _findTooltip As String
+    Private _findNextTooltip As String
+    Private _exportVisible As Boolean
+    Private _isThumbnailEnabled As Boolean
+    Private _exportTooltip As String
+    Private _printerName As String
+    Private _marginText As String
+    Private _headerText As String
+    Private _exportCaption As String
+    Private _fitToScreenText As String
+    Private _fitToWidthText As String
+    Private _exportFormat As String
+    Private _importFormat As String
+    Private _lastSavedPath As String
+    Private _pdfWrapper As PDFLibNet.PDFWrapper
+
+#End Region
+
+#Region "Windows Captions"
+
+    ''' <summary>
+    ''' Each caption setter stores the trimmed value and pushes it to its toolbar button
+    ''' immediately.
+    ''' </summary>
+    Public Property CopyTextIconTooltip As String
+        Get
+            Return _copyTextTooltip
+        End Get
+        Set(ByVal value As String)
+            _copyTextTooltip = value.Trim
+            tsbText.ToolTipText = _copyTextTooltip
+        End Set
+    End Property
+    Public Property FirstPageIconTooltip As String
+        Get
+            Return _firstPageTooltip
+        End Get
+        Set(ByVal value As String)
+            _firstPageTooltip = value.Trim
+            tsbFP.ToolTipText = _firstPageTooltip
+        End Set
+    End Property
+    Public Property NextPageIconTooltip As String
+        Get
+            Return _annotationText
+        End Get
+        Set(ByVal value As String)
+            _annotationText = value.Trim
+            tsbNP.ToolTipText = _annotationText
+        End Set
+    End Property
+    Public Property PreviousPageIconTooltip As String
+        Get
+            Return _author
+        End Get
+        Set(ByVal value As String)
+            _author = value.Trim
+            tsbPP.ToolTipText = _author
+        End Set
+    End Property
+    Public Property LastPageIconTooltip As String
+        Get
+            Return _keywords
+        End Get
+        Set(ByVal value As String)
+            _keywords = value.Trim
+            tsbLP.ToolTipText = _keywords
+        End Set
+    End Property
+    ''' <summary>
+    ''' One flag shows or hides both zoom buttons together.
+    ''' </summary>
+    Public Property ZoomIcon As Boolean
+        Get
+            Return _isEncrypted
+        End Get
+        Set(ByVal value As Boolean)
+            _isEncrypted = value
+            tsbZoomOut.Visible = _isEncrypted
+            tsbZoomIn.Visible = _isEncrypted
+        End Set
+    End Property
+    Public Property ZoomOutIconTooltip As String
+        Get
+            Return _zoomOutTooltip
+        End Get
+        Set(ByVal value As String)
+            _zoomOutTooltip = value.Trim
+            tsbZoomOut.ToolTipText = _zoomOutTooltip
+        End Set
+    End Property
+    Public Property ZoomInIconTooltip As String
+        Get
+            Return _outlineTitle
+        End Get
+        Set(ByVal value As String)
+            _outlineTitle = value.Trim
+            tsbZoomIn.ToolTipText = _outlineTitle
+        End Set
+    End Property
+    ''' <summary>
+    ''' One flag shows or hides both rotate buttons together.
+    ''' </summary>
+    Public Property RotateIcon As Boolean
+        Get
+            Return _isOutlineLoaded
+        End Get
+        Set(ByVal value As Boolean)
+            _isOutlineLoaded = value
+            tsbRotateC.Visible = _isOutlineLoaded
+            tsbRotateCC.Visible = _isOutlineLoaded
+        End Set
+    End Property
+    Public Property RotateCCIconTooltip As String
+        Get
+            Return _linkTarget
+        End Get
+        Set(ByVal value As String)
+            _linkTarget = value.Trim
+            tsbRotateCC.ToolTipText = _linkTarget
+        End Set
+    End Property
+    Public Property RotateCIconTooltip As String
+        Get
+            Return _rotateCTooltip
+        End Get
+        Set(ByVal value As String)
+            _rotateCTooltip = value.Trim
+            tsbRotateC.ToolTipText = _rotateCTooltip
+        End Set
+    End Property
+    ''' <summary>
+    ''' One flag shows or hides the search box and both search buttons together.
+    ''' </summary>
+    Public Property TextSearchIcon As Boolean
+        Get
+            Return _isTempFileOwned
+        End Get
+        Set(ByVal value As Boolean)
+            _isTempFileOwned = value
+            tstbSearchText.Visible = _isTempFileOwned
+            tsbSearch.Visible = _isTempFileOwned
+            tsbSearchNext.Visible = _isTempFileOwned
+        End Set
+    End Property
+    Public Property FindIconTooltip As String
+        Get
+            Return _findTooltip
+        End Get
+        Set(ByVal value As String)
+            _findTooltip = value.Trim
+            tsbSearch.ToolTipText = _findTooltip
+        End Set
+    End Property
+    Public Property FindNextIconTooltip As String
+        Get
+            Return _findNextTooltip
+        End Get
+        Set(ByVal value As String)
+            _findNextTooltip = value.Trim
+            tsbSearchNext.ToolTipText = _findNextTooltip
+        End Set
+    End Property
+    Public Property ExportIcon As Boolean
+        Get
+            Return _exportVisible
+        End Get
+        Set(ByVal value As Boolean)
+            _exportVisible = value
+            tsbExport.Visible = _exportVisible
+        End Set
+    End Property
+    Public Property ExportIconTooltip As String
+        Get
+            Return _exportTooltip
+        End Get
+        Set(ByVal value As String)
+            _exportTooltip = value.Trim
+            tsbExport.ToolTipText = _exportTooltip
+        End Set
+    End Property
+    Public Property SaveFileWindowCaption As String
+        Get
+            Return _printerName
+        End Get
+        Set(ByVal value As String)
+            _printerName = value.Trim
+        End Set
+    End Property
+    Public Property SaveImageIcon As Boolean
+        Get
+            Return _isDirty
+        End Get
+        Set(ByVal value As Boolean)
+            _isDirty = value
+            tsbSaveImage.Visible = _isDirty
+        End Set
+    End Property
+    Public Property SaveImageFileWindowCaption As String
+        Get
+            Return _marginText
+        End Get
+        Set(ByVal value As String)
+            _marginText = value.Trim
+        End Set
+    End Property
+    ''' <summary>
+    ''' Read by SelectFile as the title of the open dialog.
+    ''' </summary>
+    Public Property OpenFileWindowCaption As String
+        Get
+            Return _headerText
+        End Get
+        Set(ByVal value As String)
+            _headerText = value.Trim
+        End Set
+    End Property
+    Public Property ExportWindowCaption As String
+        Get
+            Return _exportCaption
+        End Get
+        Set(ByVal value As String)
+            _exportCaption = value.Trim
+        End Set
+    End Property
+    Public Property FitToScreenText As String
+        Get
+            Return _fitToScreenText
+        End Get
+        Set(ByVal value As String)
+            _fitToScreenText = value.Trim
+        End Set
+    End Property
+    Public Property FitToWidthText As String
+        Get
+            Return _fitToWidthText
+        End Get
+        Set(ByVal value As String)
+            _fitToWidthText = value.Trim
+        End Set
+    End Property
+    Public Property GoToPageText As String
+        Get
+            Return _exportFormat
+        End Get
+        Set(ByVal value As String)
+            _exportFormat = value.Trim
+        End Set
+    End Property
+    Public Property PageText As String
+        Get
+            Return _importFormat
+        End Get
+        Set(ByVal value As String)
+            _importFormat = value.Trim
+        End Set
+    End Property
+    Public Property OfText As String
+        Get
+            Return _lastSavedPath
+        End Get
+        Set(ByVal value As String)
+            _lastSavedPath = value.Trim
+        End Set
+    End Property
+    ''' <summary>
+    ''' One flag shows or hides both URL controls together.
+    ''' </summary>
+    Public Property UrlIcon As Boolean
+        Get
+            Return _isThumbnailEnabled
+        End Get
+        Set(ByVal value As Boolean)
+            _isThumbnailEnabled = value
+            tsbURL.Visible = _isThumbnailEnabled
+            tsbURLGo.Visible = _isThumbnailEnabled
+        End Set
+    End Property
+
+#End Region
+
+#Region "Properties"
+
+    ''' <summary>
+    ''' Default indexed property. It reads the page count straight from the named file with an empty
+    ''' password, independent of the document loaded in the viewer.
+    ''' </summary>
+    Default Public ReadOnly Property PageCount(ByVal FileName As String) As Int32
+        Get
+            Return PdfInfo.PdfPageReader.GetPageCount(FileName, "")
+        End Get
+    End Property
+    Public ReadOnly Property IsPDFloaded As Boolean
+        Get
+            Return _isDocumentLoaded
+        End Get
+    End Property
+    Public Property DeleteTempPDF As Boolean
+        Get
+            Return _deleteTempPdf
+        End Get
+        Set(ByVal value As Boolean)
+            _deleteTempPdf = value
+        End Set
+    End Property
+#End Region
+
+#Region "Public Methods"
+
+#Region "Printgin Functions"
+
+    Public Function PrintPDF() As Boolean
+        If _documentPath2.Trim = "" Then Return False
+        Return PrintPDF(_documentPath2)
+    End Function
+    Public Function PrintPDF(ByVal strFile As String) As Boolean
+
+        Dim _ProcessStartInfo As New System.Diagnostics.ProcessStartInfo
+
+        Try
+            _ProcessStartInfo.UseShellExecute = True
+            ' The verb asks the shell to act on the file. A verb is honoured only when
+            ' UseShellExecute is True.
+            _ProcessStartInfo.Verb = ResourceText.FileExtensions.GetString(5916)
+            _ProcessStartInfo.WindowStyle = Diagnostics.ProcessWindowStyle.Hidden
+            _ProcessStartInfo.FileName = strFile
+            System.Diagnostics.Process.Start(_ProcessStartInfo)
+        Catch ex As Exception
+        End Try
+
+    End Function
+    Public Function SetDefPrinter(ByVal strPrinter As String) As Boolean
+        Dim objShell
+        Try
+            ' The COM object is created late-bound and its method is called by name. Only a call
+            ' that completes without throwing returns True.
+            objShell = CreateObject(ResourceText.FileExtensions.GetString(5930))
+            CallByName(objShell, ResourceText.FileExtensions.GetString(5964), CallType.Method, strPrinter)
+            objShell = Nothing
+            Return True
+        Catch
+            objShell = Nothing
+            Return False
+        End Try
+    End Function
+    Public Function PrintPage() As Boolean
+        ' Returns False at once when no document is loaded.
+        If _isDocumentLoaded = False Then Return False
+        Try
+            objPDF.DocumentName = _documentPath
+            objPDF.Print()
+        Catch ex As Exception
+        End Try
+    End Function
+
+    Public Function PrintAllPages() As Boolean
+        ' Returns False at once when no document is loaded.
+        If _isDocumentLoaded = False Then Return False
+        Dim dlgPrint As New System.Windows.Forms.PrintDialog
+        With dlgPrint
+            Try
+                .AllowPrintToFile = False
+                .AllowSomePages = True
+                ' The dialog range is bounded to 1.._pageCount2, so the user cannot pick pages
+                ' outside the loaded document.
+                .PrinterSettings.FromPage = 1
+                .PrinterSettings.ToPage = _pageCount2
+                .PrinterSettings.MaximumPage = _pageCount2
+                .PrinterSettings.MinimumPage = 1
+
+                If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Me.ParentForm.Refresh()
+                    ' These two fields hold the range the user picked. PrintPageRange reads them
+                    ' while the job runs.
+                    _currentPage2 = dlgPrint.PrinterSettings.FromPage
+                    _pageCount = dlgPrint.PrinterSettings.ToPage
+                    objPDF2.DocumentName = _documentPath
+
+                    objPDF2.PrinterSettings.PrinterName = dlgPrint.PrinterSettings.PrinterName
+                    For iCopies = 1 To dlgPrint.PrinterSettings.Copies
+                        objPDF2.Print()
+                        ' Each copy after the first must start again at the first page of the
+                        ' range, because PrintPageRange leaves _currentPage2 past the end.
+                        _currentPage2 = dlgPrint.PrinterSettings.FromPage
+                    Next
+                End If
+
+                Me.ParentForm.Refresh()
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceText.FileExtensions.GetString(6002))
+            Finally
+                ' objPDF2 and the dialog are disposed whether printing ran, was cancelled or
+                ' threw. The forced collection then runs their finalizers before this method
+                ' returns.
+                If Not objPDF2 Is Nothing Then objPDF2.Dispose()
+                .Dispose()
+                System.GC.Collect()
+                System.GC.WaitForPendingFinalizers()
+            End Try
+        End With
+
+    End Function
+    ''' <summary>
+    ''' Prints exactly one page. HasMorePages = False ends the job after this single call.
+    ''' </summary>
+    Private Sub PrintCurrentPage(ByVal sender As Object, _
+                            ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        Dim pb As PictureBox = theCtlsCollection(CType(_currentPage, String))
+        ' _currentPage is one-based, and ExportAsImage wants a zero-based index.
+        Dim B As Image = ExportAsImage(_documentPath, _currentPage - 1, _renderDpi)
+        e.Graphics.DrawImage(B, e.Graphics.VisibleClipBounds)
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' Called once per printed page. Each call draws page _currentPage2 and then advances it, so
+    ''' the range is walked one page per event. HasMorePages becomes False only when the page just
+    ''' drawn equals _pageCount. With FromPage 2 and ToPage 4, the calls draw indices 1, 2 and 3,
+    ''' with HasMorePages set to True, True, False.
+    ''' </summary>
+    Private Sub PrintPageRange(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        Dim pb As PictureBox = theCtlsCollection(CType(_currentPage2, String))
+        ' ExportAsImage takes a zero-based page index, while _currentPage2 is one-based.
+        Dim B As Image = ExportAsImage(_documentPath, _currentPage2 - 1, _renderDpi)
+        e.Graphics.DrawImage(B, e.Graphics.VisibleClipBounds)
+        If _currentPage2 = _pageCount Then
+            e.HasMorePages = False
+        Else
+            e.HasMorePages = True
+        End If
+        _currentPage2 += 1
+    End Sub
+
+#End Region
+
+    Private Sub SaveCurrentPageImage(ByVal FileName As String, _
+                          ByVal TempFile As String)
+
+        Try
+            Dim pb As PictureBox = theCtlsCollection(CType(_currentPage, String))
+            ' Saving renders at _saveDpi, which can differ from the _renderDpi used for printing.
+            Dim B As Image = ExportAsImage(TempFile, _currentPage - 1, _saveDpi)
+
+            ' The image format is chosen from the file name ending. The checks run in order and
+            ' the first match wins.
+            If FileName.EndsWith(ResourceText.FileExtensions.GetString(6032)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6042)) Then
+                B.Save(FileName, Imaging.ImageFormat.Jpeg)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6054)) Then
+                B.Save(FileName, Imaging.ImageFormat.Bmp)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6064)) Then
+                B.Save(FileName, Imaging.ImageFormat.Png)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6074)) Then
+                B.Save(FileName, Imaging.ImageFormat.Gif)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6084)) Then
+                B.Save(FileName, Imaging.ImageFormat.Wmf)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6094)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6104)) Then
+                B.Save(FileName, Imaging.ImageFormat.Tiff)
+            End If
+            MsgBox(ResourceText.FileExtensions.GetString(6116) & FileName & ResourceText.FileExtensions.GetString(6130), MsgBoxStyle.Information, ResourceText.FileExtensions.GetString(6192))
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceText.FileExtensions.GetString(6232))
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' PageNumber is one-based. Any failure here is discarded without a message, unlike
+    ''' SaveCurrentPageImage.
+    ''' </summary>
+    Private Sub SavePageImage(ByVal FileName As String, _
+                              ByVal PDFFile As String, _
+                              ByVal PageNumber As Int32, _
+                              ByVal Resolution As Int32)
+
+        Try
+
+            Dim pb As PictureBox = theCtlsCollection(CType(PageNumber, String))
+            Dim B As Image = ExportAsImage(PDFFile, PageNumber - 1, Resolution)
+
+            If FileName.EndsWith(ResourceText.FileExtensions.GetString(6356)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6366)) Then
+                B.Save(FileName, Imaging.ImageFormat.Jpeg)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6378)) Then
+                B.Save(FileName, Imaging.ImageFormat.Bmp)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6388)) Then
+                B.Save(FileName, Imaging.ImageFormat.Png)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6398)) Then
+                B.Save(FileName, Imaging.ImageFormat.Gif)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6408)) Then
+                B.Save(FileName, Imaging.ImageFormat.Wmf)
+            ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6418)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6428)) Then
+                B.Save(FileName, Imaging.ImageFormat.Tiff)
+            End If
+
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Public Sub SelectFile()
+        opdf.Filter = ResourceText.FileExtensions.GetString(6440)
+        ' Clearing the name first means a cancelled dialog leaves opdf.FileName empty, so FileName
+        ' below is then set to an empty string.
+        opdf.FileName = ""
+        opdf.Title = _headerText
+        opdf.Multiselect = False
+        opdf.ShowDialog()
+        ' Repaints the parent form after the modal dialog closes.
+        Me.ParentForm.Refresh()
+        FileName = opdf.FileName
+    End Sub
+
+    Public Function OCRCurrentPage() As String
+        Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
+        Dim OutputTextFileName As String = System.IO.Path.GetTempPath & CStr(Now.Ticks) & ResourceText.FileExtensions.GetString(6490)
+        Dim strText As String = ""
+        Try
+            ' Text is first read directly from the PDF for the current page, through a temp file.
+            ' Now.Ticks gives each call its own file name in the temp folder.
+            PdfRendering.PdfRenderer.ExportPage(_pdfWrapper, OutputTextFileName, _currentPage, _currentPage)
+            strText = System.IO.File.ReadAllText(OutputTextFileName)
+            System.IO.File.Delete(OutputTextFileName)
+            ' The exported text is returned only when it matches the pattern. Otherwise execution
+            ' falls through to OCR on the page image.
+            If System.Text.RegularExpressions.Regex.IsMatch(strText, ResourceText.FileExtensions.GetString(6502)) Then
+                Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+                Return strText
+            End If
+
+        Catch ex As Exception
+            ' Reached when the export, the read or the delete throws. strText then holds whatever
+            ' was read before the failure, which may be the empty string.
+            If System.Text.RegularExpressions.Regex.IsMatch(strText, ResourceText.FileExtensions.GetString(6510)) Then
+                Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+                Return strText
+            End If
+        End Try
+        'If that failed, try getting the image:
+        Try
+            ' OCR fallback on the image of the picture box found under this key. If recognition
+            ' throws, strText keeps the value from the earlier step.
+            strText = OcrEngine.OcrReader.RecognizeText(theCtlsCollection(ResourceText.FileExtensions.GetString(6518)).Image, OcrEngine.OcrReader.StringTable.TextEntry1)
+        Catch
+        End Try
+        ' The wait cursor is reset on every return path of this method.
+        Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
+        Return strText
+    End Function
+
+    ''' <summary>
+    ''' Returns True only when the download completes. On any exception the message is shown and
+    ''' False is returned.
+    ''' </summary>
+    Public Overloads Function DownloadFile(ByVal URL As String, ByVal localFile As String) As Boolean
+        Dim client As New System.Net.WebClient
+        Try
+            client.DownloadFile(URL, localFile)
+            Return True
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceText.FileExtensions.GetString(6546))
+            Return False
+        End Try
+    End Function
+
+
+#End Region
+
+
+End Class
+End Namespace
