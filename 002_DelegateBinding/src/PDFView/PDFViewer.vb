@@ -11,7 +11,7 @@ Partial Public Class PDFViewer
 #Region "Member Variables"
     Private _currentPage2 As Int32
     Private _pageCount As Int32
-    Private _documentPath2 As String
+    Private _documentPath2 As String = ""
     Private _isDocumentLoaded As Boolean
     Private _deleteTempPdf As Boolean
     Private _documentPath As String
@@ -47,6 +47,36 @@ Partial Public Class PDFViewer
     Private _importFormat As String
     Private _lastSavedPath As String
     Private _pdfWrapper As PDFLibNet.PDFWrapper
+    Private _openIcon As Boolean
+    Private _saveIcon As Boolean
+    Private _printIcon As Boolean
+    Private _copyTextIcon As Boolean
+    Private _openIconTooltip As String
+    Private _saveIconTooltip As String
+    Private _printIconTooltip As String
+    Private _printPageIconTooltip As String
+    Private _saveImageIconTooltip As String
+    Private _allowBookmarks As Boolean
+    Private _expandBookmarks As Boolean
+    Private _exactMatch As Boolean
+    Private _openLinks As Boolean
+    Private _openHyperlinks As Boolean
+    Private _defaultPdfPrinter As Boolean
+    Private _fileStream As System.IO.Stream
+    Private _tempPdfPath As String = ""
+    Private _viewDpi As Int32 = 96
+    Private _rotation As Int32
+    Private _matchPage As Int32
+    Private _matchIndex As Int32
+    ''' <summary>
+    ''' One PictureBox a page of the open document, keyed by the page number as a string.
+    ''' </summary>
+    Private theCtlsCollection As New Dictionary(Of String, PictureBox)
+
+    ''' <summary>
+    ''' Raised with the file's path each time a document is opened.
+    ''' </summary>
+    Public Event PdfOpened(ByVal pdfFile As String)
 
 #End Region
 
@@ -63,6 +93,91 @@ Partial Public Class PDFViewer
         Set(ByVal value As String)
             _copyTextTooltip = value.Trim
             tsbText.ToolTipText = _copyTextTooltip
+        End Set
+    End Property
+    Public Property OpenIcon As Boolean
+        Get
+            Return _openIcon
+        End Get
+        Set(ByVal value As Boolean)
+            _openIcon = value
+            tsbOpen.Visible = _openIcon
+        End Set
+    End Property
+    Public Property OpenIconTooltip As String
+        Get
+            Return _openIconTooltip
+        End Get
+        Set(ByVal value As String)
+            _openIconTooltip = value.Trim
+            tsbOpen.ToolTipText = _openIconTooltip
+        End Set
+    End Property
+    Public Property SaveIcon As Boolean
+        Get
+            Return _saveIcon
+        End Get
+        Set(ByVal value As Boolean)
+            _saveIcon = value
+            tsbSave.Visible = _saveIcon
+        End Set
+    End Property
+    Public Property SaveIconTooltip As String
+        Get
+            Return _saveIconTooltip
+        End Get
+        Set(ByVal value As String)
+            _saveIconTooltip = value.Trim
+            tsbSave.ToolTipText = _saveIconTooltip
+        End Set
+    End Property
+    ''' <summary>
+    ''' One flag shows or hides both print buttons together.
+    ''' </summary>
+    Public Property PrintIcon As Boolean
+        Get
+            Return _printIcon
+        End Get
+        Set(ByVal value As Boolean)
+            _printIcon = value
+            tsbPrint.Visible = _printIcon
+            tsbPrintPage.Visible = _printIcon
+        End Set
+    End Property
+    Public Property PrintIconTooltip As String
+        Get
+            Return _printIconTooltip
+        End Get
+        Set(ByVal value As String)
+            _printIconTooltip = value.Trim
+            tsbPrint.ToolTipText = _printIconTooltip
+        End Set
+    End Property
+    Public Property PrintPageIconTooltip As String
+        Get
+            Return _printPageIconTooltip
+        End Get
+        Set(ByVal value As String)
+            _printPageIconTooltip = value.Trim
+            tsbPrintPage.ToolTipText = _printPageIconTooltip
+        End Set
+    End Property
+    Public Property SaveImageIconTooltip As String
+        Get
+            Return _saveImageIconTooltip
+        End Get
+        Set(ByVal value As String)
+            _saveImageIconTooltip = value.Trim
+            tsbSaveImage.ToolTipText = _saveImageIconTooltip
+        End Set
+    End Property
+    Public Property CopyTextIcon As Boolean
+        Get
+            Return _copyTextIcon
+        End Get
+        Set(ByVal value As Boolean)
+            _copyTextIcon = value
+            tsbText.Visible = _copyTextIcon
         End Set
     End Property
     Public Property FirstPageIconTooltip As String
@@ -263,6 +378,7 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As String)
             _fitToScreenText = value.Trim
+            tsbFitScreen.Text = _fitToScreenText
         End Set
     End Property
     Public Property FitToWidthText As String
@@ -271,6 +387,7 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As String)
             _fitToWidthText = value.Trim
+            tsbFitWidth.Text = _fitToWidthText
         End Set
     End Property
     Public Property GoToPageText As String
@@ -279,6 +396,7 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As String)
             _exportFormat = value.Trim
+            tsbGoTo.Text = _exportFormat
         End Set
     End Property
     Public Property PageText As String
@@ -287,6 +405,7 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As String)
             _importFormat = value.Trim
+            tslPage.Text = _importFormat
         End Set
     End Property
     Public Property OfText As String
@@ -295,6 +414,7 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As String)
             _lastSavedPath = value.Trim
+            tslOf.Text = PageOfText()
         End Set
     End Property
     ''' <summary>
@@ -335,6 +455,98 @@ Partial Public Class PDFViewer
         End Get
         Set(ByVal value As Boolean)
             _deleteTempPdf = value
+        End Set
+    End Property
+    Public Property ImageDPI As Int32
+        Get
+            Return _saveDpi
+        End Get
+        Set(ByVal value As Int32)
+            _saveDpi = value
+        End Set
+    End Property
+    Public Property PrintDPI As Int32
+        Get
+            Return _renderDpi
+        End Get
+        Set(ByVal value As Int32)
+            _renderDpi = value
+        End Set
+    End Property
+    Public Property AllowBookmarks As Boolean
+        Get
+            Return _allowBookmarks
+        End Get
+        Set(ByVal value As Boolean)
+            _allowBookmarks = value
+        End Set
+    End Property
+    Public Property ExpandBookmarks As Boolean
+        Get
+            Return _expandBookmarks
+        End Get
+        Set(ByVal value As Boolean)
+            _expandBookmarks = value
+        End Set
+    End Property
+    Public Property ExactMatch As Boolean
+        Get
+            Return _exactMatch
+        End Get
+        Set(ByVal value As Boolean)
+            _exactMatch = value
+        End Set
+    End Property
+    Public Property OpenLinks As Boolean
+        Get
+            Return _openLinks
+        End Get
+        Set(ByVal value As Boolean)
+            _openLinks = value
+        End Set
+    End Property
+    Public Property OpenHyperlinks As Boolean
+        Get
+            Return _openHyperlinks
+        End Get
+        Set(ByVal value As Boolean)
+            _openHyperlinks = value
+        End Set
+    End Property
+    Public Property DefaultPDFprinter As Boolean
+        Get
+            Return _defaultPdfPrinter
+        End Get
+        Set(ByVal value As Boolean)
+            _defaultPdfPrinter = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Setting a path opens that PDF; Nothing or an empty string opens nothing.
+    ''' </summary>
+    Public Property FileName As String
+        Get
+            Return _documentPath2
+        End Get
+        Set(ByVal value As String)
+            If value <> "" Then LoadDocument(value, False)
+        End Set
+    End Property
+    ''' <summary>
+    ''' Setting a stream copies it into a temp PDF and opens that; Nothing opens nothing.
+    ''' </summary>
+    Public Property FileStream As System.IO.Stream
+        Get
+            Return _fileStream
+        End Get
+        Set(ByVal value As System.IO.Stream)
+            _fileStream = value
+            If value Is Nothing Then Return
+            Dim tempFile As String = System.IO.Path.GetTempPath & CStr(Now.Ticks) & ".pdf"
+            Using target As System.IO.Stream = System.IO.File.Create(tempFile)
+                value.CopyTo(target)
+            End Using
+            LoadDocument(tempFile, True)
         End Set
     End Property
 #End Region
@@ -600,6 +812,251 @@ Partial Public Class PDFViewer
 
 #End Region
 
+
+#Region "Viewer"
+
+    ''' <summary>
+    ''' Renders a page (zero-based) of the named file at the given resolution.
+    ''' </summary>
+    Private Function ExportAsImage(ByVal PDFFile As String, ByVal PageIndex As Int32, ByVal Resolution As Int32) As Image
+        If PDFFile = _documentPath AndAlso Not _pdfWrapper Is Nothing Then
+            Return PdfRendering.PdfRenderer.RenderPageImage(_pdfWrapper, PageIndex + 1, Resolution)
+        End If
+        Using pdfOther As New PDFLibNet.PDFWrapper
+            pdfOther.LoadPDF(PDFFile)
+            Return PdfRendering.PdfRenderer.RenderPageImage(pdfOther, PageIndex + 1, Resolution)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Opens a PDF: one hidden PictureBox a page, the bookmarks, then the first page is shown.
+    ''' A temp file is deleted with the document when DeleteTempPDF is True.
+    ''' </summary>
+    Private Sub LoadDocument(ByVal PDFFile As String, ByVal IsTempFile As Boolean)
+        CloseDocument()
+        _pdfWrapper = New PDFLibNet.PDFWrapper
+        If Not _pdfWrapper.LoadPDF(PDFFile) Then
+            _pdfWrapper = Nothing
+            MsgBox("Cannot open " & PDFFile, MsgBoxStyle.Critical)
+            Return
+        End If
+        If IsTempFile Then _tempPdfPath = PDFFile
+        _documentPath = PDFFile
+        _documentPath2 = PDFFile
+        _pageCount2 = _pdfWrapper.PageCount
+        For iPage As Int32 = 1 To _pageCount2
+            Dim pb As New PictureBox With {.Name = CStr(iPage), .SizeMode = PictureBoxSizeMode.AutoSize, .Visible = False}
+            AddHandler pb.MouseClick, AddressOf Page_MouseClick
+            theCtlsCollection.Add(pb.Name, pb)
+            pnlPages.Controls.Add(pb)
+        Next
+        _isDocumentLoaded = True
+        _matchPage = 0
+        Me.Enabled = True
+        scMain.Panel1Collapsed = Not (_allowBookmarks AndAlso PdfRendering.PdfRenderer.LoadBookmarks(tvBookmarks, _pdfWrapper))
+        If _expandBookmarks Then tvBookmarks.ExpandAll()
+        ShowPage(1)
+        RaiseEvent PdfOpened(PDFFile)
+    End Sub
+
+    Private Sub CloseDocument()
+        _isDocumentLoaded = False
+        For Each pb As PictureBox In theCtlsCollection.Values
+            If Not pb.Image Is Nothing Then pb.Image.Dispose()
+            pb.Dispose()
+        Next
+        theCtlsCollection.Clear()
+        tvBookmarks.Nodes.Clear()
+        If Not _pdfWrapper Is Nothing Then _pdfWrapper.Dispose()
+        _pdfWrapper = Nothing
+        If _deleteTempPdf AndAlso _tempPdfPath <> "" Then System.IO.File.Delete(_tempPdfPath)
+        _tempPdfPath = ""
+    End Sub
+
+    ''' <summary>
+    ''' Shows a page (one-based) at the current zoom and turn; a page out of range is not taken.
+    ''' </summary>
+    Private Sub ShowPage(ByVal PageNumber As Int32)
+        If Not _isDocumentLoaded OrElse PageNumber < 1 OrElse PageNumber > _pageCount2 Then Return
+        _currentPage = PageNumber
+        Dim pb As PictureBox = theCtlsCollection(CStr(PageNumber))
+        Dim B As Image = PdfRendering.PdfRenderer.RenderPageImage(_pdfWrapper, PageNumber, _viewDpi)
+        B.RotateFlip(CType(_rotation \ 90, RotateFlipType))
+        For Each other As PictureBox In theCtlsCollection.Values
+            If Not other Is pb AndAlso Not other.Image Is Nothing Then other.Image.Dispose() : other.Image = Nothing
+            other.Visible = other Is pb
+        Next
+        If Not pb.Image Is Nothing Then pb.Image.Dispose()
+        pb.Image = B
+        tstbPage.Text = CStr(_currentPage)
+        tslOf.Text = PageOfText()
+    End Sub
+
+    Private Function PageOfText() As String
+        Return (_lastSavedPath & " " & If(_isDocumentLoaded, CStr(_pageCount2), "")).Trim
+    End Function
+
+    Private Sub tsbFP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbFP.Click
+        ShowPage(1)
+    End Sub
+    Private Sub tsbPP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbPP.Click
+        ShowPage(_currentPage - 1)
+    End Sub
+    Private Sub tsbNP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbNP.Click
+        ShowPage(_currentPage + 1)
+    End Sub
+    Private Sub tsbLP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbLP.Click
+        ShowPage(_pageCount2)
+    End Sub
+    Private Sub tsbGoTo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbGoTo.Click
+        Dim iPage As Int32
+        If Int32.TryParse(tstbPage.Text, iPage) Then ShowPage(iPage)
+        tstbPage.Text = CStr(_currentPage)
+    End Sub
+    Private Sub tstbPage_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tstbPage.KeyDown
+        If e.KeyCode = Keys.Enter Then tsbGoTo_Click(sender, e)
+    End Sub
+
+    Private Sub tsbZoomIn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbZoomIn.Click
+        _viewDpi = CInt(_viewDpi * 1.25)
+        ShowPage(_currentPage)
+    End Sub
+    Private Sub tsbZoomOut_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbZoomOut.Click
+        _viewDpi = Math.Max(10, CInt(_viewDpi / 1.25))
+        ShowPage(_currentPage)
+    End Sub
+    Private Sub tsbFitScreen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbFitScreen.Click
+        Using pctArea As New PictureBox With {.Size = pnlPages.ClientSize}
+            Dim iDpi As Int32 = PdfRendering.PdfRenderer.GetFitDpi(_pdfWrapper, pctArea)
+            If iDpi > 0 Then _viewDpi = iDpi
+        End Using
+        ShowPage(_currentPage)
+    End Sub
+    Private Sub tsbFitWidth_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbFitWidth.Click
+        If _pdfWrapper Is Nothing Then Return
+        ' The page's width in points, or its height when the page lies on its side.
+        Dim sngWidth As Single = If(_rotation Mod 180 = 0, _pdfWrapper.PageWidth, _pdfWrapper.PageHeight) * 72 / CSng(_pdfWrapper.RenderDPI)
+        _viewDpi = Math.Max(10, CInt(Math.Floor(72 * (pnlPages.ClientSize.Width - SystemInformation.VerticalScrollBarWidth) / sngWidth)))
+        ShowPage(_currentPage)
+    End Sub
+
+    Private Sub tsbRotateC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbRotateC.Click
+        _rotation = (_rotation + 90) Mod 360
+        ShowPage(_currentPage)
+    End Sub
+    Private Sub tsbRotateCC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbRotateCC.Click
+        _rotation = (_rotation + 270) Mod 360
+        ShowPage(_currentPage)
+    End Sub
+
+    Private Sub tsbSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSearch.Click
+        FindText(tstbSearchText.Text, 1, 0)
+    End Sub
+    Private Sub tsbSearchNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSearchNext.Click
+        If _matchPage = 0 Then
+            FindText(tstbSearchText.Text, 1, 0)
+        Else
+            FindText(tstbSearchText.Text, _matchPage, _matchIndex + 1)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Looks for the text from a page and a character of its text on, and shows the page of the
+    ''' match. ExactMatch matches case and whole words only; otherwise any case anywhere.
+    ''' </summary>
+    Private Function FindText(ByVal strText As String, ByVal FromPage As Int32, ByVal FromIndex As Int32) As Boolean
+        If strText = "" OrElse Not _isDocumentLoaded Then Return False
+        Dim rxText As Regex
+        If _exactMatch Then
+            rxText = New Regex("\b" & Regex.Escape(strText) & "\b")
+        Else
+            rxText = New Regex(Regex.Escape(strText), RegexOptions.IgnoreCase)
+        End If
+        For iPage As Int32 = FromPage To _pageCount2
+            Dim m As Match = rxText.Match(_pdfWrapper.PageText(iPage), If(iPage = FromPage, FromIndex, 0))
+            If m.Success Then
+                _matchPage = iPage
+                _matchIndex = m.Index
+                ShowPage(iPage)
+                Return True
+            End If
+        Next
+        MsgBox("""" & strText & """ was not found.", MsgBoxStyle.Information)
+        Return False
+    End Function
+
+    Private Sub tvBookmarks_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles tvBookmarks.NodeMouseClick
+        ShowPage(CType(e.Node.Tag, PDFLibNet.OutlineItem).Page)
+    End Sub
+
+    ''' <summary>
+    ''' Follows the link under the click: an internal one shows its page, a URI goes to the shell.
+    ''' </summary>
+    Private Sub Page_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Dim sz As Size = CType(sender, PictureBox).Image.Size
+        ' Undo the turn, then the zoom, to get the point in page points.
+        Dim pt As PointF = e.Location
+        Select Case _rotation
+            Case 90 : pt = New PointF(e.Y, sz.Width - e.X)
+            Case 180 : pt = New PointF(sz.Width - e.X, sz.Height - e.Y)
+            Case 270 : pt = New PointF(sz.Height - e.Y, e.X)
+        End Select
+        pt = New PointF(pt.X * 72 / _viewDpi, pt.Y * 72 / _viewDpi)
+        For Each link As PDFLibNet.PageLink In _pdfWrapper.PageLinks(_currentPage)
+            If link.Bounds.Contains(pt) Then
+                If link.Uri Is Nothing Then
+                    If _openLinks Then ShowPage(link.Page)
+                ElseIf _openHyperlinks Then
+                    System.Diagnostics.Process.Start(link.Uri)
+                End If
+                Return
+            End If
+        Next
+    End Sub
+
+    Private Sub tsbOpen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbOpen.Click
+        SelectFile()
+    End Sub
+
+    Private Function AskFileName(ByVal strTitle As String, ByVal strFilter As String) As String
+        Using dlgSave As New SaveFileDialog With {.Title = strTitle, .Filter = strFilter}
+            If dlgSave.ShowDialog() = DialogResult.OK Then Return dlgSave.FileName
+        End Using
+        Return ""
+    End Function
+
+    Private Sub tsbSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSave.Click
+        Dim strFile As String = AskFileName(_printerName, "PDF (*.pdf)|*.pdf")
+        If strFile <> "" Then System.IO.File.Copy(_documentPath, strFile, True)
+    End Sub
+    Private Sub tsbSaveImage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSaveImage.Click
+        Dim strFile As String = AskFileName(_marginText, "JPEG, PNG, BMP, GIF, WMF, TIFF|*.jpg;*.jpeg;*.png;*.bmp;*.gif;*.wmf;*.tif;*.tiff")
+        If strFile <> "" Then SaveCurrentPageImage(strFile, _documentPath)
+    End Sub
+    Private Sub tsbExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbExport.Click
+        Dim strFile As String = AskFileName(_exportCaption, "")
+        If strFile <> "" Then PdfRendering.PdfRenderer.ExportPage(_pdfWrapper, strFile)
+    End Sub
+    Private Sub tsbText_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbText.Click
+        Dim strText As String = OCRCurrentPage()
+        If strText <> "" Then Clipboard.SetText(strText)
+    End Sub
+    Private Sub tsbPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbPrint.Click
+        If _defaultPdfPrinter Then
+            PrintPDF()
+        Else
+            PrintAllPages()
+        End If
+    End Sub
+    Private Sub tsbPrintPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbPrintPage.Click
+        PrintPage()
+    End Sub
+    Private Sub tsbURLGo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbURLGo.Click
+        Dim localFile As String = System.IO.Path.GetTempPath & CStr(Now.Ticks) & ".pdf"
+        If DownloadFile(tsbURL.Text.Trim, localFile) Then LoadDocument(localFile, True)
+    End Sub
+
+#End Region
 
 End Class
 End Namespace
