@@ -654,7 +654,8 @@ Partial Public Class PDFViewer
         Dim pb As PictureBox = theCtlsCollection(CType(_currentPage, String))
         ' _currentPage is one-based, and ExportAsImage wants a zero-based index.
         Dim B As Image = ExportAsImage(_documentPath, _currentPage - 1, _renderDpi)
-        e.Graphics.DrawImage(B, e.Graphics.VisibleClipBounds)
+        ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
+        e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
         e.HasMorePages = False
     End Sub
 
@@ -668,7 +669,8 @@ Partial Public Class PDFViewer
         Dim pb As PictureBox = theCtlsCollection(CType(_currentPage2, String))
         ' ExportAsImage takes a zero-based page index, while _currentPage2 is one-based.
         Dim B As Image = ExportAsImage(_documentPath, _currentPage2 - 1, _renderDpi)
-        e.Graphics.DrawImage(B, e.Graphics.VisibleClipBounds)
+        ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
+        e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
         If _currentPage2 = _pageCount Then
             e.HasMorePages = False
         Else
@@ -1007,7 +1009,11 @@ Partial Public Class PDFViewer
                 If link.Uri Is Nothing Then
                     If _openLinks Then ShowPage(link.Page)
                 ElseIf _openHyperlinks Then
-                    System.Diagnostics.Process.Start(link.Uri)
+                    Try
+                        System.Diagnostics.Process.Start(link.Uri)
+                    Catch ex As Exception
+                        MsgBox(ex.Message & " " & link.Uri, MsgBoxStyle.Critical)
+                    End Try
                 End If
                 Return
             End If
