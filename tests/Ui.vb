@@ -21,8 +21,10 @@ Module Ui
         Return viewer.tslPage.Text & " [" & viewer.tstbPage.Text & "] " & viewer.tslOf.Text
     End Function
 
-    ''' <summary>A real mouse click (xdotool) at a point of a control.</summary>
+    ''' <summary>A real mouse click (xdotool) at a point of a control, scrolled into view in its panel.</summary>
     Sub ClickAt(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
+        If TypeOf target.Parent Is Panel Then CType(target.Parent, Panel).AutoScrollPosition = New Drawing.Point(x - 50, y - 50)
+        Application.DoEvents()
         Dim screen As Drawing.Point = target.PointToScreen(New Drawing.Point(x, y))
         Diagnostics.Process.Start("xdotool", String.Format("mousemove --sync {0} {1} click 1", screen.X, screen.Y)).WaitForExit()
         Dim until As Date = Now.AddSeconds(1)
