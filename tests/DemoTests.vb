@@ -35,9 +35,9 @@ Public Class DemoTests
 
     <Fact>
     Sub OpenButtonShowsFirstPageAndRaisesPdfOpened()
-        Assert.Equal({"Open PDF File"}, Answer(Sub() viewer.tsbOpen.PerformClick(), Sample))
+        Dim button As Drawing.Rectangle = viewer.tsbOpen.Bounds
+        Assert.Equal({"Open PDF File"}, Answer(Sub() ClickAt(viewer.tsMain, button.X + 5, button.Y + 5), Sample))
         Assert.True(viewer.IsPDFloaded)
-        Assert.True(viewer.Enabled)
         Assert.Equal(Sample, viewer.FileName)
         Assert.Equal(Sample, form.TextBox1.Text)
         Assert.Equal("1", ShownPage(viewer).Name)

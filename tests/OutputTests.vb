@@ -51,7 +51,9 @@ Public Class OutputTests
     <Fact>
     Sub PrintAllPrintsEveryPageOnTheDefaultPrinter()
         Dim before As String() = PrintedPdfs()
-        Assert.Equal({"Print"}, Answer(Sub() viewer.tsbPrint.PerformClick()))
+        Dim started As Boolean
+        Assert.Equal({"Print"}, Answer(Sub() started = viewer.PrintAllPages()))
+        Assert.True(started)
         Dim printed As String = NextPrintedPdf(before)
         Assert.NotNull(printed)
         Assert.Equal(3, viewer(printed))
@@ -62,7 +64,7 @@ Public Class OutputTests
     Sub PrintPagePrintsTheCurrentPage()
         viewer.tsbLP.PerformClick()
         Dim before As String() = PrintedPdfs()
-        viewer.tsbPrintPage.PerformClick()
+        Assert.True(viewer.PrintPage())
         Dim printed As String = NextPrintedPdf(before)
         Assert.NotNull(printed)
         Assert.Equal(1, viewer(printed))

@@ -89,7 +89,7 @@ Partial Class Form1
         Me.PdfViewer1.CopyTextIconTooltip = "Copy Page Text to Clipboard"
         Me.PdfViewer1.DefaultPDFprinter = False
         Me.PdfViewer1.DeleteTempPDF = False
-        Me.PdfViewer1.Enabled = False
+        Me.PdfViewer1.Enabled = True
         Me.PdfViewer1.ExactMatch = False
         Me.PdfViewer1.ExpandBookmarks = False
         Me.PdfViewer1.ExportIcon = True

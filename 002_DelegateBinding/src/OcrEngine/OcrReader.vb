@@ -30,20 +30,20 @@ Namespace OcrEngine
 
         Friend Shared Function RecognizeText(ByVal e As Image, ByVal o As String) As String
             Dim p As Integer : Dim q As String = ""
-            Dim r As New tessnet2.Tesseract
-            r.Init(Nothing, o, False)
-            Dim s As New List(Of Word)
-            ' Throws InvalidCastException if the image is not a Bitmap.
-            s = r.DoOCR(CType(e, Bitmap), Rectangle.Empty)
-            p = Tesseract.LineCount(s)
-            Dim t As Integer
-            For t = 0 To p - 1
-                ' Every line, the last included, is followed by ChrW(10420): two lines give two
-                ' separators, and no lines give an empty string.
-                q &= Tesseract.GetLineText(s, t) & ChrW(10420)
-            Next
+            Using r As New tessnet2.Tesseract
+                r.Init(Nothing, o, False)
+                Dim s As New List(Of Word)
+                ' Throws InvalidCastException if the image is not a Bitmap.
+                s = r.DoOCR(CType(e, Bitmap), Rectangle.Empty)
+                p = Tesseract.LineCount(s)
+                Dim t As Integer
+                For t = 0 To p - 1
+                    ' Every line, the last included, is followed by ChrW(10420): two lines give two
+                    ' separators, and no lines give an empty string.
+                    q &= Tesseract.GetLineText(s, t) & ChrW(10420)
+                Next
 
-            r.Dispose()
+            End Using
             Return q
         End Function 'RecognizeText
 

@@ -571,6 +571,7 @@ Partial Public Class PDFViewer
             _ProcessStartInfo.WindowStyle = Diagnostics.ProcessWindowStyle.Hidden
             _ProcessStartInfo.FileName = strFile
             System.Diagnostics.Process.Start(_ProcessStartInfo)
+            Return True
         Catch ex As Exception
         End Try
 
@@ -595,7 +596,9 @@ Partial Public Class PDFViewer
         Try
             objPDF.DocumentName = _documentPath
             objPDF.Print()
+            Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceText.FileExtensions.GetString(6002))
         End Try
     End Function
 
@@ -629,6 +632,7 @@ Partial Public Class PDFViewer
                         ' range, because PrintPageRange leaves _currentPage2 past the end.
                         _currentPage2 = dlgPrint.PrinterSettings.FromPage
                     Next
+                    PrintAllPages = True
                 End If
 
                 Me.ParentForm.Refresh()
@@ -656,6 +660,7 @@ Partial Public Class PDFViewer
         Dim B As Image = ExportAsImage(_documentPath, _currentPage - 1, _renderDpi)
         ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
         e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
+        B.Dispose()
         e.HasMorePages = False
     End Sub
 
@@ -671,6 +676,7 @@ Partial Public Class PDFViewer
         Dim B As Image = ExportAsImage(_documentPath, _currentPage2 - 1, _renderDpi)
         ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
         e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
+        B.Dispose()
         If _currentPage2 = _pageCount Then
             e.HasMorePages = False
         Else
@@ -704,6 +710,7 @@ Partial Public Class PDFViewer
             ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6094)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6104)) Then
                 B.Save(FileName, Imaging.ImageFormat.Tiff)
             End If
+            B.Dispose()
             MsgBox(ResourceText.FileExtensions.GetString(6116) & FileName & ResourceText.FileExtensions.GetString(6130), MsgBoxStyle.Information, ResourceText.FileExtensions.GetString(6192))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, ResourceText.FileExtensions.GetString(6232))
@@ -738,7 +745,7 @@ Partial Public Class PDFViewer
             ElseIf FileName.EndsWith(ResourceText.FileExtensions.GetString(6418)) OrElse FileName.EndsWith(ResourceText.FileExtensions.GetString(6428)) Then
                 B.Save(FileName, Imaging.ImageFormat.Tiff)
             End If
-
+            B.Dispose()
 
         Catch ex As Exception
 
@@ -854,7 +861,6 @@ Partial Public Class PDFViewer
         Next
         _isDocumentLoaded = True
         _matchPage = 0
-        Me.Enabled = True
         scMain.Panel1Collapsed = Not (_allowBookmarks AndAlso PdfRendering.PdfRenderer.LoadBookmarks(tvBookmarks, _pdfWrapper))
         If _expandBookmarks Then tvBookmarks.ExpandAll()
         ShowPage(1)

@@ -77,10 +77,11 @@ Friend Class PdfRenderer
                 ' The temporary control only supplies a window handle for RenderPage. The returned
                 ' image comes from the bitmap drawn afterwards.
                 TmpControl = New PictureBox
-                pdfFile.RenderPage(TmpControl.Handle)
-                'Create image from rendered page
-                RenderPageImage = RenderPageBitmap(pdfFile)
-                TmpControl.Dispose()
+                Using TmpControl
+                    pdfFile.RenderPage(TmpControl.Handle)
+                    'Create image from rendered page
+                    RenderPageImage = RenderPageBitmap(pdfFile)
+                End Using
             End If
         Catch ex As Exception
             Throw ex 'shouldn't happen, but does
@@ -109,6 +110,7 @@ Friend Class PdfRenderer
                 RenderPageBitmap = BmpDest
             End If
         Catch ex As Exception
+            If Not BmpDest Is Nothing Then BmpDest.Dispose()
             Throw ex 'shouldn't happen, but does
         End Try
     End Function
