@@ -9,43 +9,42 @@ Partial Public Class PDFViewer
     Inherits UserControl
 
 #Region "Member Variables"
-    Private _currentPage2 As Int32
-    Private _pageCount As Int32
-    Private _documentPath2 As String = ""
+    Private _printPage As Int32
+    Private _printToPage As Int32
+    Private _documentPath As String = ""
     Private _isDocumentLoaded As Boolean
     Private _deleteTempPdf As Boolean
-    Private _documentPath As String
-    Private _pageCount2 As Int32
+    Private _pageCount As Int32
     Private _currentPage As Int32
-    Private _renderDpi As Int32
-    Private _saveDpi As Int32
-    Private _isDirty As Boolean
+    Private _printDpi As Int32
+    Private _imageDpi As Int32
+    Private _saveImageIcon As Boolean
     Private _copyTextTooltip As String
     Private _firstPageTooltip As String
-    Private _annotationText As String
-    Private _author As String
-    Private _keywords As String
-    Private _isEncrypted As Boolean
+    Private _nextPageTooltip As String
+    Private _previousPageTooltip As String
+    Private _lastPageTooltip As String
+    Private _zoomIcon As Boolean
     Private _zoomOutTooltip As String
-    Private _outlineTitle As String
-    Private _isOutlineLoaded As Boolean
-    Private _linkTarget As String
+    Private _zoomInTooltip As String
+    Private _rotateIcon As Boolean
+    Private _rotateCCTooltip As String
     Private _rotateCTooltip As String
-    Private _isTempFileOwned As Boolean
+    Private _textSearchIcon As Boolean
     Private _findTooltip As String
     Private _findNextTooltip As String
     Private _exportVisible As Boolean
-    Private _isThumbnailEnabled As Boolean
+    Private _urlIcon As Boolean
     Private _exportTooltip As String
-    Private _printerName As String
-    Private _marginText As String
-    Private _headerText As String
+    Private _saveFileCaption As String
+    Private _saveImageFileCaption As String
+    Private _openFileCaption As String
     Private _exportCaption As String
     Private _fitToScreenText As String
     Private _fitToWidthText As String
-    Private _exportFormat As String
-    Private _importFormat As String
-    Private _lastSavedPath As String
+    Private _goToPageText As String
+    Private _pageText As String
+    Private _ofText As String
     Private _pdfWrapper As PDFLibNet.PDFWrapper
     Private _openIcon As Boolean
     Private _saveIcon As Boolean
@@ -191,29 +190,29 @@ Partial Public Class PDFViewer
     End Property
     Public Property NextPageIconTooltip As String
         Get
-            Return _annotationText
+            Return _nextPageTooltip
         End Get
         Set(ByVal value As String)
-            _annotationText = value.Trim
-            tsbNP.ToolTipText = _annotationText
+            _nextPageTooltip = value.Trim
+            tsbNP.ToolTipText = _nextPageTooltip
         End Set
     End Property
     Public Property PreviousPageIconTooltip As String
         Get
-            Return _author
+            Return _previousPageTooltip
         End Get
         Set(ByVal value As String)
-            _author = value.Trim
-            tsbPP.ToolTipText = _author
+            _previousPageTooltip = value.Trim
+            tsbPP.ToolTipText = _previousPageTooltip
         End Set
     End Property
     Public Property LastPageIconTooltip As String
         Get
-            Return _keywords
+            Return _lastPageTooltip
         End Get
         Set(ByVal value As String)
-            _keywords = value.Trim
-            tsbLP.ToolTipText = _keywords
+            _lastPageTooltip = value.Trim
+            tsbLP.ToolTipText = _lastPageTooltip
         End Set
     End Property
     ''' <summary>
@@ -221,12 +220,12 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property ZoomIcon As Boolean
         Get
-            Return _isEncrypted
+            Return _zoomIcon
         End Get
         Set(ByVal value As Boolean)
-            _isEncrypted = value
-            tsbZoomOut.Visible = _isEncrypted
-            tsbZoomIn.Visible = _isEncrypted
+            _zoomIcon = value
+            tsbZoomOut.Visible = _zoomIcon
+            tsbZoomIn.Visible = _zoomIcon
         End Set
     End Property
     Public Property ZoomOutIconTooltip As String
@@ -240,11 +239,11 @@ Partial Public Class PDFViewer
     End Property
     Public Property ZoomInIconTooltip As String
         Get
-            Return _outlineTitle
+            Return _zoomInTooltip
         End Get
         Set(ByVal value As String)
-            _outlineTitle = value.Trim
-            tsbZoomIn.ToolTipText = _outlineTitle
+            _zoomInTooltip = value.Trim
+            tsbZoomIn.ToolTipText = _zoomInTooltip
         End Set
     End Property
     ''' <summary>
@@ -252,21 +251,21 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property RotateIcon As Boolean
         Get
-            Return _isOutlineLoaded
+            Return _rotateIcon
         End Get
         Set(ByVal value As Boolean)
-            _isOutlineLoaded = value
-            tsbRotateC.Visible = _isOutlineLoaded
-            tsbRotateCC.Visible = _isOutlineLoaded
+            _rotateIcon = value
+            tsbRotateC.Visible = _rotateIcon
+            tsbRotateCC.Visible = _rotateIcon
         End Set
     End Property
     Public Property RotateCCIconTooltip As String
         Get
-            Return _linkTarget
+            Return _rotateCCTooltip
         End Get
         Set(ByVal value As String)
-            _linkTarget = value.Trim
-            tsbRotateCC.ToolTipText = _linkTarget
+            _rotateCCTooltip = value.Trim
+            tsbRotateCC.ToolTipText = _rotateCCTooltip
         End Set
     End Property
     Public Property RotateCIconTooltip As String
@@ -283,13 +282,13 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property TextSearchIcon As Boolean
         Get
-            Return _isTempFileOwned
+            Return _textSearchIcon
         End Get
         Set(ByVal value As Boolean)
-            _isTempFileOwned = value
-            tstbSearchText.Visible = _isTempFileOwned
-            tsbSearch.Visible = _isTempFileOwned
-            tsbSearchNext.Visible = _isTempFileOwned
+            _textSearchIcon = value
+            tstbSearchText.Visible = _textSearchIcon
+            tsbSearch.Visible = _textSearchIcon
+            tsbSearchNext.Visible = _textSearchIcon
         End Set
     End Property
     Public Property FindIconTooltip As String
@@ -330,27 +329,27 @@ Partial Public Class PDFViewer
     End Property
     Public Property SaveFileWindowCaption As String
         Get
-            Return _printerName
+            Return _saveFileCaption
         End Get
         Set(ByVal value As String)
-            _printerName = value.Trim
+            _saveFileCaption = value.Trim
         End Set
     End Property
     Public Property SaveImageIcon As Boolean
         Get
-            Return _isDirty
+            Return _saveImageIcon
         End Get
         Set(ByVal value As Boolean)
-            _isDirty = value
-            tsbSaveImage.Visible = _isDirty
+            _saveImageIcon = value
+            tsbSaveImage.Visible = _saveImageIcon
         End Set
     End Property
     Public Property SaveImageFileWindowCaption As String
         Get
-            Return _marginText
+            Return _saveImageFileCaption
         End Get
         Set(ByVal value As String)
-            _marginText = value.Trim
+            _saveImageFileCaption = value.Trim
         End Set
     End Property
     ''' <summary>
@@ -358,10 +357,10 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property OpenFileWindowCaption As String
         Get
-            Return _headerText
+            Return _openFileCaption
         End Get
         Set(ByVal value As String)
-            _headerText = value.Trim
+            _openFileCaption = value.Trim
         End Set
     End Property
     Public Property ExportWindowCaption As String
@@ -392,28 +391,28 @@ Partial Public Class PDFViewer
     End Property
     Public Property GoToPageText As String
         Get
-            Return _exportFormat
+            Return _goToPageText
         End Get
         Set(ByVal value As String)
-            _exportFormat = value.Trim
-            tsbGoTo.Text = _exportFormat
+            _goToPageText = value.Trim
+            tsbGoTo.Text = _goToPageText
         End Set
     End Property
     Public Property PageText As String
         Get
-            Return _importFormat
+            Return _pageText
         End Get
         Set(ByVal value As String)
-            _importFormat = value.Trim
-            tslPage.Text = _importFormat
+            _pageText = value.Trim
+            tslPage.Text = _pageText
         End Set
     End Property
     Public Property OfText As String
         Get
-            Return _lastSavedPath
+            Return _ofText
         End Get
         Set(ByVal value As String)
-            _lastSavedPath = value.Trim
+            _ofText = value.Trim
             tslOf.Text = PageOfText()
         End Set
     End Property
@@ -422,12 +421,12 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property UrlIcon As Boolean
         Get
-            Return _isThumbnailEnabled
+            Return _urlIcon
         End Get
         Set(ByVal value As Boolean)
-            _isThumbnailEnabled = value
-            tsbURL.Visible = _isThumbnailEnabled
-            tsbURLGo.Visible = _isThumbnailEnabled
+            _urlIcon = value
+            tsbURL.Visible = _urlIcon
+            tsbURLGo.Visible = _urlIcon
         End Set
     End Property
 
@@ -459,18 +458,18 @@ Partial Public Class PDFViewer
     End Property
     Public Property ImageDPI As Int32
         Get
-            Return _saveDpi
+            Return _imageDpi
         End Get
         Set(ByVal value As Int32)
-            _saveDpi = value
+            _imageDpi = value
         End Set
     End Property
     Public Property PrintDPI As Int32
         Get
-            Return _renderDpi
+            Return _printDpi
         End Get
         Set(ByVal value As Int32)
-            _renderDpi = value
+            _printDpi = value
         End Set
     End Property
     Public Property AllowBookmarks As Boolean
@@ -526,7 +525,7 @@ Partial Public Class PDFViewer
     ''' </summary>
     Public Property FileName As String
         Get
-            Return _documentPath2
+            Return _documentPath
         End Get
         Set(ByVal value As String)
             If value <> "" Then LoadDocument(value, False)
@@ -553,11 +552,11 @@ Partial Public Class PDFViewer
 
 #Region "Public Methods"
 
-#Region "Printgin Functions"
+#Region "Printing Functions"
 
     Public Function PrintPDF() As Boolean
-        If _documentPath2.Trim = "" Then Return False
-        Return PrintPDF(_documentPath2)
+        If _documentPath.Trim = "" Then Return False
+        Return PrintPDF(_documentPath)
     End Function
     Public Function PrintPDF(ByVal strFile As String) As Boolean
 
@@ -610,27 +609,27 @@ Partial Public Class PDFViewer
             Try
                 .AllowPrintToFile = False
                 .AllowSomePages = True
-                ' The dialog range is bounded to 1.._pageCount2, so the user cannot pick pages
+                ' The dialog range is bounded to 1.._pageCount, so the user cannot pick pages
                 ' outside the loaded document.
                 .PrinterSettings.FromPage = 1
-                .PrinterSettings.ToPage = _pageCount2
-                .PrinterSettings.MaximumPage = _pageCount2
+                .PrinterSettings.ToPage = _pageCount
+                .PrinterSettings.MaximumPage = _pageCount
                 .PrinterSettings.MinimumPage = 1
 
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     Me.ParentForm.Refresh()
                     ' These two fields hold the range the user picked. PrintPageRange reads them
                     ' while the job runs.
-                    _currentPage2 = dlgPrint.PrinterSettings.FromPage
-                    _pageCount = dlgPrint.PrinterSettings.ToPage
+                    _printPage = dlgPrint.PrinterSettings.FromPage
+                    _printToPage = dlgPrint.PrinterSettings.ToPage
                     objPDF2.DocumentName = _documentPath
 
                     objPDF2.PrinterSettings.PrinterName = dlgPrint.PrinterSettings.PrinterName
                     For iCopies = 1 To dlgPrint.PrinterSettings.Copies
                         objPDF2.Print()
                         ' Each copy after the first must start again at the first page of the
-                        ' range, because PrintPageRange leaves _currentPage2 past the end.
-                        _currentPage2 = dlgPrint.PrinterSettings.FromPage
+                        ' range, because PrintPageRange leaves _printPage past the end.
+                        _printPage = dlgPrint.PrinterSettings.FromPage
                     Next
                     PrintAllPages = True
                 End If
@@ -655,9 +654,8 @@ Partial Public Class PDFViewer
     ''' </summary>
     Private Sub PrintCurrentPage(ByVal sender As Object, _
                             ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim pb As PictureBox = theCtlsCollection(CType(_currentPage, String))
         ' _currentPage is one-based, and ExportAsImage wants a zero-based index.
-        Dim B As Image = ExportAsImage(_documentPath, _currentPage - 1, _renderDpi)
+        Dim B As Image = ExportAsImage(_documentPath, _currentPage - 1, _printDpi)
         ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
         e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
         B.Dispose()
@@ -665,24 +663,23 @@ Partial Public Class PDFViewer
     End Sub
 
     ''' <summary>
-    ''' Called once per printed page. Each call draws page _currentPage2 and then advances it, so
+    ''' Called once per printed page. Each call draws page _printPage and then advances it, so
     ''' the range is walked one page per event. HasMorePages becomes False only when the page just
-    ''' drawn equals _pageCount. With FromPage 2 and ToPage 4, the calls draw indices 1, 2 and 3,
+    ''' drawn equals _printToPage. With FromPage 2 and ToPage 4, the calls draw indices 1, 2 and 3,
     ''' with HasMorePages set to True, True, False.
     ''' </summary>
     Private Sub PrintPageRange(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim pb As PictureBox = theCtlsCollection(CType(_currentPage2, String))
-        ' ExportAsImage takes a zero-based page index, while _currentPage2 is one-based.
-        Dim B As Image = ExportAsImage(_documentPath, _currentPage2 - 1, _renderDpi)
+        ' ExportAsImage takes a zero-based page index, while _printPage is one-based.
+        Dim B As Image = ExportAsImage(_documentPath, _printPage - 1, _printDpi)
         ' Mono's print Graphics reports empty VisibleClipBounds; the page bounds stand in then.
         e.Graphics.DrawImage(B, If(e.Graphics.VisibleClipBounds.IsEmpty, e.PageBounds, e.Graphics.VisibleClipBounds))
         B.Dispose()
-        If _currentPage2 = _pageCount Then
+        If _printPage = _printToPage Then
             e.HasMorePages = False
         Else
             e.HasMorePages = True
         End If
-        _currentPage2 += 1
+        _printPage += 1
     End Sub
 
 #End Region
@@ -692,8 +689,8 @@ Partial Public Class PDFViewer
 
         Try
             Dim pb As PictureBox = theCtlsCollection(CType(_currentPage, String))
-            ' Saving renders at _saveDpi, which can differ from the _renderDpi used for printing.
-            Dim B As Image = ExportAsImage(TempFile, _currentPage - 1, _saveDpi)
+            ' Saving renders at _imageDpi, which can differ from the _printDpi used for printing.
+            Dim B As Image = ExportAsImage(TempFile, _currentPage - 1, _imageDpi)
 
             ' The image format is chosen from the file name ending. The checks run in order and
             ' the first match wins.
@@ -758,7 +755,7 @@ Partial Public Class PDFViewer
         ' Clearing the name first means a cancelled dialog leaves opdf.FileName empty, so FileName
         ' below is then set to an empty string.
         opdf.FileName = ""
-        opdf.Title = _headerText
+        opdf.Title = _openFileCaption
         opdf.Multiselect = False
         opdf.ShowDialog()
         ' Repaints the parent form after the modal dialog closes.
@@ -851,9 +848,8 @@ Partial Public Class PDFViewer
         End If
         If IsTempFile Then _tempPdfPath = PDFFile
         _documentPath = PDFFile
-        _documentPath2 = PDFFile
-        _pageCount2 = _pdfWrapper.PageCount
-        For iPage As Int32 = 1 To _pageCount2
+        _pageCount = _pdfWrapper.PageCount
+        For iPage As Int32 = 1 To _pageCount
             Dim pb As New PictureBox With {.Name = CStr(iPage), .SizeMode = PictureBoxSizeMode.AutoSize, .Visible = False}
             AddHandler pb.MouseClick, AddressOf Page_MouseClick
             theCtlsCollection.Add(pb.Name, pb)
@@ -885,7 +881,7 @@ Partial Public Class PDFViewer
     ''' Shows a page (one-based) at the current zoom and turn; a page out of range is not taken.
     ''' </summary>
     Private Sub ShowPage(ByVal PageNumber As Int32)
-        If Not _isDocumentLoaded OrElse PageNumber < 1 OrElse PageNumber > _pageCount2 Then Return
+        If Not _isDocumentLoaded OrElse PageNumber < 1 OrElse PageNumber > _pageCount Then Return
         _currentPage = PageNumber
         Dim pb As PictureBox = theCtlsCollection(CStr(PageNumber))
         Dim B As Image = PdfRendering.PdfRenderer.RenderPageImage(_pdfWrapper, PageNumber, _viewDpi)
@@ -901,7 +897,7 @@ Partial Public Class PDFViewer
     End Sub
 
     Private Function PageOfText() As String
-        Return (_lastSavedPath & " " & If(_isDocumentLoaded, CStr(_pageCount2), "")).Trim
+        Return (_ofText & " " & If(_isDocumentLoaded, CStr(_pageCount), "")).Trim
     End Function
 
     Private Sub tsbFP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbFP.Click
@@ -914,7 +910,7 @@ Partial Public Class PDFViewer
         ShowPage(_currentPage + 1)
     End Sub
     Private Sub tsbLP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbLP.Click
-        ShowPage(_pageCount2)
+        ShowPage(_pageCount)
     End Sub
     Private Sub tsbGoTo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbGoTo.Click
         Dim iPage As Int32
@@ -980,7 +976,7 @@ Partial Public Class PDFViewer
         Else
             rxText = New Regex(Regex.Escape(strText), RegexOptions.IgnoreCase)
         End If
-        For iPage As Int32 = FromPage To _pageCount2
+        For iPage As Int32 = FromPage To _pageCount
             Dim m As Match = rxText.Match(_pdfWrapper.PageText(iPage), If(iPage = FromPage, FromIndex, 0))
             If m.Success Then
                 _matchPage = iPage
@@ -1038,11 +1034,11 @@ Partial Public Class PDFViewer
     End Function
 
     Private Sub tsbSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSave.Click
-        Dim strFile As String = AskFileName(_printerName, "PDF (*.pdf)|*.pdf")
+        Dim strFile As String = AskFileName(_saveFileCaption, "PDF (*.pdf)|*.pdf")
         If strFile <> "" Then System.IO.File.Copy(_documentPath, strFile, True)
     End Sub
     Private Sub tsbSaveImage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSaveImage.Click
-        Dim strFile As String = AskFileName(_marginText, "JPEG, PNG, BMP, GIF, WMF, TIFF|*.jpg;*.jpeg;*.png;*.bmp;*.gif;*.wmf;*.tif;*.tiff")
+        Dim strFile As String = AskFileName(_saveImageFileCaption, "JPEG, PNG, BMP, GIF, WMF, TIFF|*.jpg;*.jpeg;*.png;*.bmp;*.gif;*.wmf;*.tif;*.tiff")
         If strFile <> "" Then SaveCurrentPageImage(strFile, _documentPath)
     End Sub
     Private Sub tsbExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbExport.Click
