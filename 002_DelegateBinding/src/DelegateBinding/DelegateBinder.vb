@@ -7,17 +7,17 @@ Namespace DelegateBinding
 
         Friend Delegate Sub ActionHandler(ByVal o As Object)
         Friend Shared DeclaringModule As [Module] = GetType(DelegateBinder).Assembly.ManifestModule
-        Friend Shared Sub BindDelegateFields(ByVal typemdt As Integer)
-            ' typemdt is a row number added to &H2000000: 5 resolves token &H2000005.
-            Dim t As Type = DeclaringModule.ResolveType(&H2000000 + typemdt)
-            Dim p As Reflection.FieldInfo
-            Dim q As Reflection.MethodInfo
-            For Each p In t.GetFields()
+        Friend Shared Sub BindDelegateFields(ByVal typeRow As Integer)
+            ' typeRow is a row number added to &H2000000: 5 resolves token &H2000005.
+            Dim delegateType As Type = DeclaringModule.ResolveType(&H2000000 + typeRow)
+            Dim field As Reflection.FieldInfo
+            Dim method As Reflection.MethodInfo
+            For Each field In delegateType.GetFields()
                 ' The field's token plus &H6000000 gives the method token: &H4000003 becomes
                 ' &HA000003.
-                q = CType(DeclaringModule.ResolveMethod(p.MetadataToken + &H6000000), Reflection.MethodInfo)
-                ' Fields are set as Shared, with t as the delegate type.
-                p.SetValue(Nothing, [Delegate].CreateDelegate(t, q))
+                method = CType(DeclaringModule.ResolveMethod(field.MetadataToken + &H6000000), Reflection.MethodInfo)
+                ' Fields are set as Shared, each to a delegate of delegateType.
+                field.SetValue(Nothing, [Delegate].CreateDelegate(delegateType, method))
             Next
         End Sub
 

@@ -28,23 +28,22 @@ Namespace OcrEngine
         End Structure
 
 
-        Friend Shared Function RecognizeText(ByVal e As Image, ByVal o As String) As String
-            Dim p As Integer : Dim q As String = ""
-            Using r As New tessnet2.Tesseract
-                r.Init(Nothing, o, False)
-                Dim s As New List(Of Word)
+        Friend Shared Function RecognizeText(ByVal pageImage As Image, ByVal language As String) As String
+            Dim lineCount As Integer : Dim text As String = ""
+            Using ocr As New tessnet2.Tesseract
+                ocr.Init(Nothing, language, False)
                 ' Throws InvalidCastException if the image is not a Bitmap.
-                s = r.DoOCR(CType(e, Bitmap), Rectangle.Empty)
-                p = Tesseract.LineCount(s)
-                Dim t As Integer
-                For t = 0 To p - 1
+                Dim words As List(Of Word) = ocr.DoOCR(CType(pageImage, Bitmap), Rectangle.Empty)
+                lineCount = Tesseract.LineCount(words)
+                Dim lineIndex As Integer
+                For lineIndex = 0 To lineCount - 1
                     ' Every line, the last included, is followed by ChrW(10420): two lines give two
                     ' separators, and no lines give an empty string.
-                    q &= Tesseract.GetLineText(s, t) & ChrW(10420)
+                    text &= Tesseract.GetLineText(words, lineIndex) & ChrW(10420)
                 Next
 
             End Using
-            Return q
+            Return text
         End Function 'RecognizeText
 
     End Class

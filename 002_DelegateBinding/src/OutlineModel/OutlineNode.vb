@@ -3,7 +3,7 @@ Imports PDFLibNet
 Namespace OutlineModel
 
 ''' <summary>
-''' pdfOutlineItem
+''' OutlineNode
 ''' </summary>
 Friend Class OutlineNode
 
@@ -20,7 +20,7 @@ Friend Class OutlineNode
     ''' </summary>
     Friend Document As PDFWrapper = Nothing
     ''' <summary>
-    ''' Collection of Children pdfOutlineItems (pdfOutlineItem collection)
+    ''' Collection of Children OutlineNodes (OutlineNode collection)
     ''' </summary>
     Friend ChildNodes As List(Of OutlineNode)
 
@@ -33,7 +33,7 @@ Friend Class OutlineNode
     End Function
 
     ''' <summary>
-    ''' Initialize pdfOutlineItem
+    ''' Initialize OutlineNode
     ''' </summary>
     ''' <param name="strTitle">OutlineItem Title</param>
     ''' <param name="olItem">OutlineItem object</param>

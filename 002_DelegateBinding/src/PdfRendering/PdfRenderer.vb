@@ -10,7 +10,7 @@ Friend Class PdfRenderer
     ''' Calculates zoom (DPI) so that PDF fits to requested bounds ( to window )
     ''' </summary>
     Friend Shared Function GetFitDpi(ByRef pdfFile As PDFLibNet.PDFWrapper, ByRef pctPage As PictureBox) As Integer
-        Dim DpiX, DpiY As Integer
+        Dim iPageW, iPageH As Integer
         Dim ScaleFactor As Single
         Dim iW, iH As Integer
         Dim pctTest As PictureBox
@@ -22,11 +22,10 @@ Friend Class PdfRenderer
                 If pdfFile.PageWidth > 0 And pdfFile.PageHeight > 0 Then
                     ' Multiplying the page size by this factor gives the size at 72 DPI.
                     ScaleFactor = 72 / pdfFile.RenderDPI
-                    ' The names are crossed here: iW holds the box height and iH holds its width.
-                    iW = pctPage.Height
-                    iH = pctPage.Width
-                    DpiY = pdfFile.PageHeight
-                    DpiX = pdfFile.PageWidth 'needs paper size scaled on ren dpi, eg a4=595*200/72
+                    iH = pctPage.Height
+                    iW = pctPage.Width
+                    iPageH = pdfFile.PageHeight
+                    iPageW = pdfFile.PageWidth 'needs paper size scaled on ren dpi, eg a4=595*200/72
 
                     ' A throwaway box is used so that pctPage itself is never resized.
                     pctTest = New PictureBox()
@@ -35,9 +34,9 @@ Friend Class PdfRenderer
                     ' When the box and the page differ in orientation, the test box is turned so
                     ' its long side lies along the page's long side. And binds tighter than Or
                     ' here.
-                    If iH > iW And DpiX < DpiY Or iH < iW And DpiX > DpiY Then
-                        pctTest.Width = iW
-                        pctTest.Height = iH
+                    If iW > iH And iPageW < iPageH Or iW < iH And iPageW > iPageH Then
+                        pctTest.Width = iH
+                        pctTest.Height = iW
                     End If
 
                     ' Example: a 595 by 842 point page in an 800 by 1000 box gives 1.344 across
@@ -106,7 +105,6 @@ Friend Class PdfRenderer
                     pdfFile.DrawPageHDC(hDC)
                     g.ReleaseHdc()
                 End Using
-                g.Dispose()
                 RenderPageBitmap = BmpDest
             End If
         Catch ex As Exception
